@@ -2,10 +2,11 @@ Option Compare Text
 
 Imports InputHelperLib
 
+<Global.Microsoft.VisualBasic.CompilerServices.DesignerGenerated()> _
 Partial Public Class Main
     Inherits System.Windows.Forms.Form
 
-    Private Sub KeyboardHook_KeyUp(ByVal sender As Object, ByVal e As InputHelperLib.InputHelper.Hooks.KeyboardHookEventArgs)
+    Private Sub KeyboardHook_KeyUp(ByVal sender As Object, ByVal e As InputHelperLib.InputHelper.Hooks.KeyboardHookEventArgs) Handles KeyboardHook.KeyUp
         ' Key releases are never swallowed, so other applications still receive every key-up
         ' event.
         e.Block = False
@@ -21,9 +22,10 @@ Partial Public Class Main
         Me.ShowInTaskbar = True
     End Sub
 
-    Private Sub Main_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs)
+    Private Sub Main_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.FormClosing
         ' Cancelling the close keeps the process and tray icon alive; Exit in the tray menu is the
-        ' only way out.
+        ' only way out. Application.Exit raises no Closing event on Windows, but Mono raises it.
+        If CType(e, FormClosingEventArgs).CloseReason = CloseReason.ApplicationExitCall Then Return
         e.Cancel = True
 
         Me.Visible = False

@@ -17,7 +17,7 @@ Partial Public Class Main
     ''' couldfollow holds "й", and only the Shift test tells the two apart. The String.Compare(a, b)
     ''' calls used in several branches are case-sensitive and are not affected by Option Compare.
     ''' </summary>
-    Private Sub KeyboardHook_KeyDown(ByVal sender As Object, ByVal e As KeyboardHookEventArgs)
+    Private Sub KeyboardHook_KeyDown(ByVal sender As Object, ByVal e As KeyboardHookEventArgs) Handles KeyboardHook.KeyDown
         ' These five variables hold the virtual-key codes that the letter tables use for
         ' punctuation keys: ё/Ё, э/Э, ю/Ю, ь/Ь and ъ/Ъ, and the second-key marks in Armenian,
         ' Georgian and Tajik. Which OEM code a given key sends depends on the layout, so the codes
@@ -308,9 +308,9 @@ Partial Public Class Main
                         Return
 
                     ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow = "Й" Then
-                        SendKeys.Send("{BACKSPACE}")
                         e.Block = True
                         RUWoT()
+                        SendKeys.Send("{BACKSPACE}")
                         SendKeys.Send("Ё")
                         couldfollow = "Ё"
                         Return
@@ -1215,7 +1215,7 @@ Partial Public Class Main
                         SendKeys.Send("{BACKSPACE}")
                         e.Block = True
                         SendKeys.Send("Ū")
-                        couldfollow = "Š"
+                        couldfollow = "Ū"
 
                     ElseIf e.KeyCode = Keys.X And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow = "u" Then
                         SendKeys.Send("{BACKSPACE}")
@@ -3256,7 +3256,6 @@ Partial Public Class Main
                         couldfollow = "ш"
                         Return
                     ElseIf e.KeyCode = itaesign And e.Modifiers = InputHelper.ModifierKeys.Shift Then
-                        SendKeys.Send("{BACKSPACE}")
                         e.Block = True
                         SendKeys.Send("Ъ")
                         couldfollow = "Ъ"
@@ -3324,6 +3323,86 @@ Partial Public Class Main
             End If
 
         End If
+    End Sub
+
+    ' One hook for the life of the form: every key-down and key-up of the system goes through it.
+    Private WithEvents KeyboardHook As New KeyboardHook
+
+    ' The last character sent, or the last Latin letter let through (see KeyboardHook_KeyDown).
+    Friend couldfollow As String = " "
+    ' WoT: the World of Tanks path of the Russian table. enter_onoff: game mode's Enter toggle.
+    Friend WoT, Transliter_enabled, enter_onoff As Boolean
+
+    ' Read anew on every key, so that a change of input language counts from the next key.
+    Private ReadOnly Property myCurrentLanguage As InputLanguage
+        Get
+            Return InputLanguage.CurrentInputLanguage
+        End Get
+    End Property
+
+    ' Asks the licence server whether the e-mail and serial are valid. Only its answer "valid"
+    ' lets the handler run; any other answer, or an error, shows Log-In with that message.
+    Public Sub Main_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+        enter_onoff = My.Settings.game_mode
+        Dim answer As String
+        Try
+            Using client As New Net.WebClient()
+                answer = client.DownloadString(My.Settings.licence_server & "?email=" & Uri.EscapeDataString(My.Settings.email) & "&serial=" & Uri.EscapeDataString(My.Settings.serial))
+            End Using
+        Catch ex As Exception
+            answer = ex.Message
+        End Try
+
+        My.Settings.may_start = (answer = "valid")
+        If My.Settings.may_start = True Then
+            Me.Enabled = True
+        Else
+            Login.Show()
+            Login.Lb_msg.Text = answer
+        End If
+    End Sub
+
+    ' Switches transliteration on or off, with the same signs as the game-mode Enter toggle.
+    Private Sub OnOff()
+        If Transliter_enabled = False Then
+            Transliter_enabled = True
+            pb_onoff.Image = My.Resources.on1
+            Me.Text = "Enabled"
+            Tray.Icon = My.Resources._on
+            EnableDisable.Text = "Disable"
+            If My.Settings.show_ttp = "on" Then Tray.ShowBalloonTip(1000, "Transliter", "ON", ToolTipIcon.Info)
+        Else
+            Transliter_enabled = False
+            pb_onoff.Image = My.Resources.off1
+            Me.Text = "Disabled"
+            Tray.Icon = My.Resources.off
+            EnableDisable.Text = "Enable"
+            If My.Settings.show_ttp = "on" Then Tray.ShowBalloonTip(1000, "Transliter", "OFF", ToolTipIcon.Info)
+        End If
+    End Sub
+
+    ' Types the text on the clipboard again through the chosen language's table, as if it were
+    ' typed with transliteration on. Letters and spaces go through KeyboardHook_KeyDown as their
+    ' keys; what the table does not block is typed as it is.
+    Private Sub TRText()
+        Dim wasEnabled As Boolean = Transliter_enabled
+        Transliter_enabled = True
+        couldfollow = " "
+        For Each ch As Char In Clipboard.GetText()
+            If ch = " "c Or (AscW(ch) < 128 And Char.IsLetter(ch)) Then
+                Dim key As New KeyboardHookEventArgs(CType(AscW(Char.ToUpperInvariant(ch)), Keys), If(Char.IsUpper(ch), InputHelper.ModifierKeys.Shift, InputHelper.ModifierKeys.None))
+                KeyboardHook_KeyDown(Me, key)
+                If key.Block = True Then Continue For
+            End If
+            If "+^%~(){}[]".Contains(ch) Then SendKeys.Send("{" & ch & "}") Else SendKeys.Send(ch)
+        Next
+        Transliter_enabled = wasEnabled
+    End Sub
+
+    ' Under WoT the Russian table only holds С, З, Ц or Й in couldfollow. Before any other key of
+    ' the table, the held letter is typed, so that no letter is lost.
+    Private Sub RUWoT()
+        If WoT = True And (couldfollow = "С" Or couldfollow = "З" Or couldfollow = "Ц" Or couldfollow = "Й") Then SendKeys.Send(couldfollow)
     End Sub
 
 End Class
