@@ -11,11 +11,12 @@ Friend Module Ui
         Return form
     End Function
 
-    ' Main behind the licence check: the test itself sets may_start after Main_Load, the only way
-    ' past it. Transliteration is switched on or off with F2, as a user does.
+    ' Main behind the licence check: the test itself sets may_start, and enables Main, after
+    ' Main_Load, the only way past it. Transliteration is switched on or off with F2.
     Friend Function Behind(lang As String, Optional enabled As Boolean = True) As Main
         Dim form As Main = Loaded()
         Settings.may_start = True
+        form.Enabled = True
         Settings.translit_lang = lang
         ' No balloon tips: under Mono a balloon left open crashes the tray icon's finalizer.
         Settings.show_ttp = "off"
