@@ -6,8 +6,10 @@ Public Class LicenceTests
     Public Sub Load_refused_by_the_server_shows_LogIn_with_its_answer_over_a_disabled_Main()
         Dim form As Main = Loaded()
         Settings.may_start = True
+        Settings.game_mode = Not form.enter_onoff
         form.Main_Load(form, EventArgs.Empty)
 
+        Assert.Equal(Settings.game_mode, form.enter_onoff)
         Assert.False(Settings.may_start)
         Assert.True(MyProject.Forms.Login.Visible)
         Assert.Equal("refused", MyProject.Forms.Login.Lb_msg.Text)
