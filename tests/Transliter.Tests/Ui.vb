@@ -32,8 +32,8 @@ Friend Module Ui
         Return Application.FilterMessage(m)
     End Function
 
-    ' Presses and releases a key, holding the modifier key (Shift by default) around it when
-    ' asked; True when the key-down was blocked.
+    ' Presses and releases a key, holding a modifier key (ShiftKey, ControlKey, Menu) around it
+    ' when one is given; True when the key-down was blocked.
     Friend Function Press(key As Keys, Optional held As Keys = Keys.None) As Boolean
         If held <> Keys.None Then Send(WM_KEYDOWN, held)
         Dim blocked As Boolean = Send(WM_KEYDOWN, key)
