@@ -67,6 +67,11 @@ Public Class OnOffTests
         Dim wow As String = IO.Path.Combine(IO.Path.GetTempPath(), "Wow")
         IO.File.Copy("/bin/sleep", wow, True)
         Using game As Process = Process.Start(wow, "60")
+            ' Process.Start can return before the child bears its new name.
+            For i As Integer = 1 To 50
+                If Process.GetProcessesByName("Wow").Length > 0 Then Exit For
+                Threading.Thread.Sleep(100)
+            Next
             Try
                 Assert.False(Press(Keys.Enter))
                 Assert.True(form.Transliter_enabled)
