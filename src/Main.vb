@@ -3394,7 +3394,12 @@ Partial Public Class Main
                 KeyboardHook_KeyDown(Me, key)
                 If key.Block = True Then Continue For
             End If
-            If "+^%~(){}[]".Contains(ch) Then SendKeys.Send("{" & ch & "}") Else SendKeys.Send(ch)
+            ' Mono's SendKeys rejects the braced ( ) [ ] { } that Windows takes, and has no form
+            ' for ( or { at all; such a character is left out and the rest is still typed.
+            Try
+                If "+^%~(){}[]".Contains(ch) Then SendKeys.Send("{" & ch & "}") Else SendKeys.Send(ch)
+            Catch ex As ArgumentException
+            End Try
         Next
         Transliter_enabled = wasEnabled
     End Sub

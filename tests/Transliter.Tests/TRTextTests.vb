@@ -13,4 +13,13 @@ Public Class TRTextTests
         Press(Keys.F4)
         Assert.Equal(" ", form.couldfollow)
     End Sub
+
+    <Fact>
+    Public Sub F4_leaves_out_what_SendKeys_rejects_and_still_restores_the_state()
+        Dim form As Main = Behind("russian", enabled:=False)
+        Clipboard.SetText("(sh)")
+        Press(Keys.F4)
+        Assert.Equal("ш", form.couldfollow)
+        Assert.False(form.Transliter_enabled)
+    End Sub
 End Class
