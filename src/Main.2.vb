@@ -25,7 +25,12 @@ Partial Public Class Main
     Private Sub Main_Closing(ByVal sender As System.Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles MyBase.FormClosing
         ' Cancelling the close keeps the process and tray icon alive; Exit in the tray menu is the
         ' only way out. Application.Exit raises no Closing event on Windows, but Mono raises it.
-        If CType(e, FormClosingEventArgs).CloseReason = CloseReason.ApplicationExitCall Then Return
+        If CType(e, FormClosingEventArgs).CloseReason = CloseReason.ApplicationExitCall Then
+            ' Mono's NotifyIcon(IContainer) does not join components, so Dispose would leave Tray
+            ' to the finalizer, which fails once X has gone if a balloon was shown.
+            Tray.Dispose()
+            Return
+        End If
         e.Cancel = True
 
         Me.Visible = False

@@ -13,10 +13,15 @@ Public Class TrayTests
 
     <Fact>
     Public Sub Exit_in_the_tray_menu_or_in_LogIn_clears_may_start_and_quits()
+        ' Closing first shows a balloon; the tray icon must go with Main, while X is still there.
         Dim form As Main = Behind("russian", enabled:=False)
+        Dim trayDisposed As Boolean
+        AddHandler form.Tray.Disposed, Sub() trayDisposed = True
+        form.Close()
         form.ExitToolStripMenuItem.PerformClick()
         Assert.False(Settings.may_start)
         Assert.True(form.IsDisposed)
+        Assert.True(trayDisposed)
         ForgetHook(form)
 
         form = Loaded()

@@ -18,8 +18,6 @@ Friend Module Ui
         Settings.may_start = True
         form.Enabled = True
         Settings.translit_lang = lang
-        ' No balloon tips: under Mono a balloon left open crashes the tray icon's finalizer.
-        Settings.show_ttp = "off"
         form.WoT = False
         If form.Transliter_enabled <> enabled Then Press(Keys.F2)
         form.couldfollow = " "
