@@ -205,17 +205,17 @@ Partial Public Class Main
                         End If
                     End If
 
-                    ' The single-letter A rules skip Й and Я (and, through Option Compare Text, й
-                    ' and я) so that the j+a branches further down can take the key. Example
+                    ' The single-letter A rules skip Й (and, through Option Compare Text, й)
+                    ' so that the j+a branches further down can take the key. Example
                     ' outside WoT: j, a gives й, then {BACKSPACE} and я.
-                    If e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow <> "Й" And couldfollow <> "Я" Then
+                    If e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow <> "Й" Then
                         e.Block = True
                         RUWoT()
                         SendKeys.Send("А")
                         couldfollow = "А"
                         Return
 
-                    ElseIf e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow <> "й" And couldfollow <> "я" Then
+                    ElseIf e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow <> "й" Then
                         e.Block = True
                         RUWoT()
                         SendKeys.Send("а")
@@ -441,14 +441,14 @@ Partial Public Class Main
                         couldfollow = "н"
                         Return
 
-                    ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow <> "Ё" Then
+                    ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.Shift Then
                         RUWoT()
                         e.Block = True
                         SendKeys.Send("О")
                         couldfollow = "О"
                         Return
 
-                    ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow <> "ё" Then
+                    ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.None Then
                         RUWoT()
                         e.Block = True
                         SendKeys.Send("о")
@@ -1245,6 +1245,10 @@ Partial Public Class Main
                         couldfollow = "S"
                     ElseIf e.KeyCode = Keys.S And e.Modifiers = InputHelper.ModifierKeys.None Then
                         couldfollow = "s"
+                    ElseIf e.KeyCode <> Keys.ShiftKey And e.KeyCode <> Keys.LShiftKey And e.KeyCode <> Keys.RShiftKey Then
+                        ' Any other key but Shift (b, a digit, Space) ends the letter, so that the
+                        ' next a, e, i, u or x does not rewrite what was typed after it.
+                        couldfollow = " "
                     End If
 
                 ElseIf My.Settings.translit_lang = "hebrew" Then 'hebrew ----------------------------------------'
@@ -1398,16 +1402,18 @@ Partial Public Class Main
                         SendKeys.Send("ך")
                         couldfollow = "ך"
                         Return
+                    ElseIf e.KeyCode = Keys.Space Then
+                        couldfollow = " "
                     End If
 
                 ElseIf My.Settings.translit_lang = "ukrainian" Then
                     'ukrainian ----------------------------------------'
-                    If e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow <> "Й" And couldfollow <> "Я" Then
+                    If e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow <> "Й" Then
                         e.Block = True
                         SendKeys.Send("А")
                         couldfollow = "А"
                         Return
-                    ElseIf e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow <> "й" And couldfollow <> "я" Then
+                    ElseIf e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow <> "й" Then
                         e.Block = True
                         SendKeys.Send("а")
                         couldfollow = "а"
@@ -1774,6 +1780,8 @@ Partial Public Class Main
                         SendKeys.Send("я")
                         couldfollow = "я"
                         Return
+                    ElseIf e.KeyCode = Keys.Space Then
+                        couldfollow = " "
                     End If
 
                 ElseIf My.Settings.translit_lang = "armenian" Then 'armenian'
@@ -2235,16 +2243,18 @@ Partial Public Class Main
                         SendKeys.Send("և")
                         couldfollow = "և"
                         Return
+                    ElseIf e.KeyCode = Keys.Space Then
+                        couldfollow = " "
                     End If
 
                 ElseIf My.Settings.translit_lang = "belarusian" Then 'belarusian ----------------------------------------'
 
-                    If e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow <> "Й" And couldfollow <> "Я" Then
+                    If e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow <> "Й" Then
                         e.Block = True
                         SendKeys.Send("А")
                         couldfollow = "А"
                         Return
-                    ElseIf e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow <> "й" And couldfollow <> "я" Then
+                    ElseIf e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow <> "й" Then
                         e.Block = True
                         SendKeys.Send("а")
                         couldfollow = "а"
@@ -2289,12 +2299,12 @@ Partial Public Class Main
                         SendKeys.Send("д")
                         couldfollow = "д"
                         Return
-                    ElseIf e.KeyCode = Keys.E And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow <> "А" And couldfollow <> "Й" Then
+                    ElseIf e.KeyCode = Keys.E And e.Modifiers = InputHelper.ModifierKeys.Shift Then
                         e.Block = True
                         SendKeys.Send("Е")
                         couldfollow = "Е"
                         Return
-                    ElseIf e.KeyCode = Keys.E And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow <> "а" And couldfollow <> "й" Then
+                    ElseIf e.KeyCode = Keys.E And e.Modifiers = InputHelper.ModifierKeys.None Then
                         e.Block = True
                         SendKeys.Send("е")
                         couldfollow = "е"
@@ -2421,13 +2431,13 @@ Partial Public Class Main
                         couldfollow = "н"
                         Return
 
-                    ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow <> "Ё" Then
+                    ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.Shift Then
                         e.Block = True
                         SendKeys.Send("О")
                         couldfollow = "О"
                         Return
 
-                    ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow <> "ё" Then
+                    ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.None Then
                         e.Block = True
                         SendKeys.Send("о")
                         couldfollow = "о"
@@ -2651,6 +2661,8 @@ Partial Public Class Main
                         couldfollow = "я"
                         Return
 
+                    ElseIf e.KeyCode = Keys.Space Then
+                        couldfollow = " "
                     End If
 
                 ElseIf My.Settings.translit_lang = "georgian" Then 'georgian'
@@ -2882,15 +2894,17 @@ Partial Public Class Main
                         SendKeys.Send("ჰ")
                         couldfollow = "ჰ"
                         Return
+                    ElseIf e.KeyCode = Keys.Space Then
+                        couldfollow = " "
                     End If
 
                 ElseIf My.Settings.translit_lang = "tajik" Then 'tajik ----------------------------------------'
-                    If e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow <> "Й" And couldfollow <> "Я" Then
+                    If e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow <> "Й" Then
                         e.Block = True
                         SendKeys.Send("А")
                         couldfollow = "А"
                         Return
-                    ElseIf e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow <> "й" And couldfollow <> "я" Then
+                    ElseIf e.KeyCode = Keys.A And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow <> "й" Then
                         e.Block = True
                         SendKeys.Send("а")
                         couldfollow = "а"
@@ -3026,13 +3040,14 @@ Partial Public Class Main
                         couldfollow = "й"
                         Return
                     ElseIf e.KeyCode = qasksign And String.Compare(couldfollow, "Й") = 0 Then
-
+                        SendKeys.Send("{BACKSPACE}")
                         e.Block = True
                         SendKeys.Send("Ӣ")
                         couldfollow = "Ӣ"
                         Return
 
                     ElseIf e.KeyCode = qasksign And String.Compare(couldfollow, "й") = 0 Then
+                        SendKeys.Send("{BACKSPACE}")
                         e.Block = True
                         SendKeys.Send("ӣ")
                         couldfollow = "ӣ"
@@ -3094,13 +3109,13 @@ Partial Public Class Main
                         SendKeys.Send("н")
                         couldfollow = "н"
                         Return
-                    ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.Shift And couldfollow <> "Ё" Then
+                    ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.Shift Then
                         e.Block = True
                         SendKeys.Send("О")
                         couldfollow = "О"
                         Return
 
-                    ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.None And couldfollow <> "ё" Then
+                    ElseIf e.KeyCode = Keys.O And e.Modifiers = InputHelper.ModifierKeys.None Then
                         e.Block = True
                         SendKeys.Send("о")
                         couldfollow = "о"

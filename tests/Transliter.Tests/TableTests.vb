@@ -17,6 +17,11 @@ Public Class TableTests
         Shifted(Keys.J)
         Assert.True(Shifted(Keys.O))
         Assert.Equal("Ё", form.couldfollow)
+        Assert.True(Press(Keys.O))
+        Assert.Equal("о", form.couldfollow)
+        Type(Keys.J, Keys.A)
+        Assert.True(Press(Keys.A))
+        Assert.Equal("а", form.couldfollow)
     End Sub
 
     <Fact>
@@ -49,6 +54,9 @@ Public Class TableTests
         Assert.Equal("a", form.couldfollow)
         Assert.True(Press(Keys.A))
         Assert.Equal("ą", form.couldfollow)
+        Type(Keys.A, Keys.B)
+        Assert.False(Press(Keys.A))
+        Assert.Equal("a", form.couldfollow)
         Shifted(Keys.U)
         Assert.True(Shifted(Keys.X))
         Assert.Equal("Ū", form.couldfollow)
@@ -88,6 +96,9 @@ Public Class TableTests
         Assert.Equal("ю", form.couldfollow)
         Assert.True(Press(Keys.W))
         Assert.Equal("ў", form.couldfollow)
+        Press(Keys.A)
+        Assert.True(Press(Keys.E))
+        Assert.Equal("е", form.couldfollow)
     End Sub
 
     <Fact>
@@ -126,5 +137,13 @@ Public Class TableTests
         Press(Keys.F2)
         Assert.False(Press(Keys.S))
         Assert.Equal("х", form.couldfollow)
+
+        For Each lang As String In {"ukrainian", "belarusian", "hebrew", "armenian", "georgian"}
+            form = Behind(lang)
+            Press(Keys.H)
+            Dim alone As String = form.couldfollow
+            Type(Keys.S, Keys.Space, Keys.H)
+            Assert.Equal(alone, form.couldfollow)
+        Next
     End Sub
 End Class
