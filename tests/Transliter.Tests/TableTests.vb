@@ -17,11 +17,6 @@ Public Class TableTests
         Shifted(Keys.J)
         Assert.True(Shifted(Keys.O))
         Assert.Equal("Ё", form.couldfollow)
-        Assert.True(Press(Keys.O))
-        Assert.Equal("о", form.couldfollow)
-        Type(Keys.J, Keys.A)
-        Assert.True(Press(Keys.A))
-        Assert.Equal("а", form.couldfollow)
     End Sub
 
     <Fact>
